@@ -43,7 +43,7 @@ Public Class Form1
 				passflg = 1
 			Else
 				srFile.Close()
-				If usetoroku.ShowDialog() = Windows.Forms.DialogResult.OK Then
+				If usetoroku.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
 					' Only a dialog closed with OK rewrites IMPFREQ.TEX, key line first and
 					' name second, the order read back above.
 					srwFile = New IO.StreamWriter("IMPFREQ.TEX")
@@ -59,7 +59,7 @@ Public Class Form1
 			' passflg as it was.
 			Select Case Err.Number
 				Case 53
-					If usetoroku.ShowDialog() = Windows.Forms.DialogResult.OK Then
+					If usetoroku.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
 						srwFile = New IO.StreamWriter("IMPFREQ.TEX")
 						srwFile.WriteLine(usetoroku.torokuno)
 						srwFile.WriteLine(usetoroku.usname)
