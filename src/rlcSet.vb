@@ -28,6 +28,8 @@ Public Class rlcSet
         Condenser.Visible = True : capacity.Visible = False : c_unit.Visible = False
         yokosen.Visible = True
         btnOK.Enabled = False
+        ' Mono keeps the last opening's DialogResult, so a Close() below would return OK again.
+        DialogResult = DialogResult.None
         resistance.Text = "" : inductance.Text = "" : capacity.Text = ""
         ' The paths are relative, so the files are looked up in the current working directory. A
         ' missing file throws and the form does not load.

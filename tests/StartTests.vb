@@ -14,7 +14,7 @@ Public Class StartTests
                     Assert.True(CType(Member(f, name), Control).Visible, name)
                 Next
                 Assert.False(CType(Member(f, "freq_char_grf"), Button).Enabled)
-                f.Close()
+                Finish(f)
             End Sub)
     End Sub
 
@@ -32,13 +32,13 @@ Public Class StartTests
                 Assert.Equal({"12345", "山田"}, File.ReadAllLines("IMPFREQ.TEX"))
                 Assert.Equal(0, f.passflg)
                 Assert.EndsWith("［評価版］", f.Text)
-                f.Close()
+                Finish(f)
                 Dialogs.Clear()
                 Dim g As New Form1()
                 g.Show()
                 Assert.Equal("ユーザー登録", Dialogs(0))
                 Assert.Equal(0, g.passflg)
-                g.Close()
+                Finish(g)
                 File.Delete("IMPFREQ.TEX")
             End Sub)
     End Sub

@@ -44,13 +44,17 @@ Public Module Ui
             Dim text = GetType(MessageBox).GetNestedType("MessageBoxForm", Flags)
             Dialogs.Add(f.Text)
             If f.GetType() Is text Then Messages.Add(CStr(text.GetField("msgbox_text", Flags).GetValue(f)))
-            If pending.Count > 0 Then
-                pending.Dequeue()(f)
-            ElseIf f.GetType() Is text Then
-                CType(f.Controls.OfType(Of Button)().First(), Button).PerformClick()
-            Else
-                f.Close()
-            End If
+            Dim h As Action(Of Form) = If(pending.Count > 0, pending.Dequeue(), Nothing)
+            ' Answered after this Tick returns, so that a dialog the answer opens is answered too.
+            ctl.BeginInvoke(New MethodInvoker(Sub()
+                                                  If h IsNot Nothing Then
+                                                      h(shown)
+                                                  ElseIf shown.GetType() Is text Then
+                                                      shown.Controls.OfType(Of Button)().First().PerformClick()
+                                                  Else
+                                                      shown.Close()
+                                                  End If
+                                              End Sub))
         Next
     End Sub
 
@@ -58,13 +62,14 @@ Public Module Ui
     Public Sub Run(body As Action)
         Init()
         Dim err As Exception = Nothing
-        ctl.Invoke(New MethodInvoker(Sub()
-                                         Try
-                                             body()
-                                         Catch ex As Exception
-                                             err = ex
-                                         End Try
-                                     End Sub))
+        Dim done = ctl.BeginInvoke(New MethodInvoker(Sub()
+                                                         Try
+                                                             body()
+                                                         Catch ex As Exception
+                                                             err = ex
+                                                         End Try
+                                                     End Sub))
+        If Not done.AsyncWaitHandle.WaitOne(20000) Then Throw New TimeoutException(String.Join(" / ", Dialogs))
         pending.Clear()
         If err IsNot Nothing Then ExceptionDispatchInfo.Capture(err).Throw()
     End Sub
@@ -117,6 +122,21 @@ Public Module Ui
         Return f
     End Function
 
+    ''' <summary>
+    ''' Disposes the dialogs Form1 owns or keeps while Form1 is alive: Mono's finalizer of an owned
+    ''' dialog touches its owner, and throws once the owner is disposed.
+    ''' </summary>
+    Public Sub Release(f As Form1)
+        For Each d In f.OwnedForms.Concat({CType(Member(f, "usetoroku"), Form), CType(Member(f, "dlgrlcSet"), Form)}).ToList()
+            d.Dispose()
+        Next
+    End Sub
+
+    Public Sub Finish(f As Form1)
+        Release(f)
+        f.Close()
+    End Sub
+
     Public Sub Cancel(f As Form)
         f.DialogResult = DialogResult.Cancel
     End Sub
@@ -129,10 +149,21 @@ Public Module Ui
                    If i >= 0 Then
                        Dim box = Find(Of TextBox)(d, {"resistance", "inductance", "capacity"}(i))
                        box.Text = value
+                       Dim seen = Messages.Count
                        Raise(box, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                       ' A refusal's message box means the dialog closed itself.
+                       If Messages.Count > seen Then Return
                        If unit IsNot Nothing Then Find(Of ComboBox)(d, {"r_unit", "l_unit", "c_unit"}(i)).SelectedItem = unit
                    End If
                    Find(Of Button)(d, "btnOK").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>The file dialog: types the path into its file name box and presses Open or Save.</summary>
+    Public Function Choose(path As String) As Action(Of Form)
+        Return Sub(d)
+                   d.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.StartsWith("テキスト文書")).Text = path
+                   d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
                End Sub
     End Function
 

@@ -15,4 +15,4 @@ lpadmin -d PDF
 dotnet build tests/Tests.vbproj -nologo -v q
 xvfb-run -a -s "-screen 0 1280x1024x24" \
   mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe \
-  tests/bin/Debug/net48/Tests.dll -noshadow -parallel none
+  tests/bin/Debug/net48/Tests.dll -noshadow -noappdomain -parallel none
