@@ -2258,7 +2258,7 @@ System.EventArgs) Handles freq_unit.SelectedIndexChanged
 			Dim srfile As System.IO.StreamReader = Nothing
 			Try
 				srfile = New IO.StreamReader(OpenFileDialog1.FileName)
-				Me.Text = titlebar_title + "－" + OpenFileDialog1.FileName.Substring(OpenFileDialog1.FileName.LastIndexOf("\") + 1)
+				Me.Text = titlebar_title + "－" + OpenFileDialog1.FileName.Substring(OpenFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar) + 1)
 				While srfile.Peek() <> -1
 					textline = srfile.ReadLine
 					Select Case textline
@@ -2566,7 +2566,7 @@ System.EventArgs) Handles freq_unit.SelectedIndexChanged
 				End If
 			End If
 			currentFileName = SaveFileDialog1.FileName
-			Me.Text = titlebar_title + "－" + SaveFileDialog1.FileName.Substring(SaveFileDialog1.FileName.LastIndexOf("\") + 1)
+			Me.Text = titlebar_title + "－" + SaveFileDialog1.FileName.Substring(SaveFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar) + 1)
 			Try
 				srfile = New IO.StreamWriter(SaveFileDialog1.FileName)
 				If lu_bk_x < max_bk_x + 1 Then

@@ -88,7 +88,7 @@ Public Class CircuitTests
     End Sub
 
     <Fact>
-    Public Sub Removing_an_element_clears_its_cell_and_value()
+    Public Sub Removing_an_element_or_a_wire_clears_its_cell()
         Run(Sub()
                 Dim f = Start()
                 Place(f, 3, 2, "Coil", "5")
@@ -98,6 +98,12 @@ Public Class CircuitTests
                 Assert.Equal(-1, CType(Member(f, "sosi"), Integer())(1))
                 Calc(f)
                 Assert.Contains("素子を配置してください。", Messages)
+                IO.File.WriteAllLines("/tmp/impfreq-wire.txt", {"yoko", "4", "1", "1", "count", "1", "0", "0", "0", "2", "1"})
+                FileTests.Open(f, "/tmp/impfreq-wire.txt")
+                Remove(f, "yokolbl", 1)
+                Assert.Equal(0, CType(Member(f, "yokoban"), Integer(,))(4, 1))
+                Assert.Equal(-1, CType(Member(f, "yokoflg"), Integer())(1))
+                Assert.Empty(CType(Member(f, "PictureBox1"), PictureBox).Controls)
                 Finish(f)
             End Sub)
     End Sub
