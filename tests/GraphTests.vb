@@ -131,4 +131,60 @@ Public Class GraphTests
                 Finish(f)
             End Sub)
     End Sub
+
+    <Fact>
+    Public Sub The_printed_page_holds_both_curves_inside_their_panels()
+        Run(Sub()
+                Dim f As Form1 = Nothing
+                Dim g = Graph(f)
+                Dim doc = CType(Member(g, "PrintDocument1"), PrintDocument)
+                Dim preview As New PreviewPrintController()
+                doc.PrintController = preview
+                doc.Print()
+                Dim pages = preview.GetPreviewPageInfo()
+                Assert.Single(pages)
+                Dim page As New Bitmap(pages(0).Image)
+                Dim s = doc.DefaultPageSettings
+                Dim left = s.Margins.Left, top = s.Margins.Top
+                Dim w = page.Width - left - s.Margins.Right, h = (page.Height - top - s.Margins.Bottom) / 3, gap = (page.Height - top - s.Margins.Bottom) / 20
+                For Each fr In {1000.0, 10000.0, 100000.0}
+                    Dim x = left + (Math.Log10(fr) - 2) * w / 4
+                    Dim z = Math.Sqrt(100 ^ 2 + (2 * Math.PI * fr * 0.01) ^ 2)
+                    Dim deg = Math.Atan(2 * Math.PI * fr * 0.01 / 100) * 180 / Math.PI
+                    Assert.True(RedNear(page, x, top + h - (Math.Log10(z) - 2) * h / 6), "|Z| at " & fr)
+                    Assert.True(RedNear(page, x, top + 2 * h + gap - deg * h / 180), "phase at " & fr)
+                Next
+                For y = 0 To page.Height - 1 Step 2
+                    Dim inside = (y >= top AndAlso y <= top + h) OrElse (y >= top + h + gap AndAlso y <= top + 2 * h + gap)
+                    If Not inside Then Assert.False(RedNear(page, page.Width \ 2, y), "red outside the panels at y " & y)
+                Next
+                g.Close()
+                Finish(f)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Preview_page_setup_and_print_run_through_the_menu_and_print_a_PDF()
+        Run(Sub()
+                Dim f As Form1 = Nothing
+                Dim g = Graph(f)
+                Dim pdf = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+                Dim before = If(IO.Directory.Exists(pdf), IO.Directory.GetFiles(pdf).Length, 0)
+                Dim seen = Messages.Count, opened = Dialogs.Count
+                Click(Member(g, "mnuPrintPreview"))
+                Answer(Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
+                Click(Member(g, "mnuPrintPageSetup"))
+                Answer(Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
+                Click(Member(g, "mnuPrintPrint"))
+                Assert.Equal(opened + 3, Dialogs.Count)
+                Assert.Equal(seen, Messages.Count)
+                Dim t0 = Now
+                While (Now - t0).TotalSeconds < 15 AndAlso If(IO.Directory.Exists(pdf), IO.Directory.GetFiles(pdf).Length, 0) = before
+                    Threading.Thread.Sleep(200)
+                End While
+                Assert.Equal(before + 1, IO.Directory.GetFiles(pdf).Length)
+                g.Close()
+                Finish(f)
+            End Sub)
+    End Sub
 End Class

@@ -2,7 +2,7 @@
 # Installs what the build, the program and the tests need, builds, and runs all tests under Xvfb.
 set -euo pipefail
 cd "$(dirname "$0")/.."
-pkgs="mono-complete xvfb xauth fonts-droid-fallback libx11-dev cups printer-driver-cups-pdf"
+pkgs="mono-complete xvfb xauth fonts-droid-fallback libx11-dev cups printer-driver-cups-pdf xclip"
 if ! dpkg -s $pkgs >/dev/null 2>&1; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $pkgs >/dev/null
