@@ -46,6 +46,9 @@ Public Class CopyTests
                 Assert.InRange(c.Width, g.ClientSize.Width, g.Width)
                 Assert.True(Count(c, Color.FromArgb(50, 50, 170)) > c.Width * c.Height / 16 / 4)
                 g.Close()
+                Dim screen = Form1.CaptureScreen()
+                Assert.Equal(Windows.Forms.Screen.PrimaryScreen.Bounds.Size, screen.Size)
+                Assert.True(Count(screen, f.BackColor) > 0)
                 Finish(f)
             End Sub)
     End Sub

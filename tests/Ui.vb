@@ -41,15 +41,15 @@ Public Module Ui
             handled.Add(f)
             Dim shown As Form = f
             AddHandler f.VisibleChanged, Sub() If Not shown.Visible Then handled.Remove(shown)
-            Dim text = GetType(MessageBox).GetNestedType("MessageBoxForm", Flags)
+            Dim boxType = GetType(MessageBox).GetNestedType("MessageBoxForm", Flags)
             Dialogs.Add(f.Text)
-            If f.GetType() Is text Then Messages.Add(CStr(text.GetField("msgbox_text", Flags).GetValue(f)))
+            If f.GetType() Is boxType Then Messages.Add(CStr(boxType.GetField("msgbox_text", Flags).GetValue(f)))
             Dim h As Action(Of Form) = If(pending.Count > 0, pending.Dequeue(), Nothing)
             ' Answered after this Tick returns, so that a dialog the answer opens is answered too.
             ctl.BeginInvoke(New MethodInvoker(Sub()
                                                   If h IsNot Nothing Then
                                                       h(shown)
-                                                  ElseIf shown.GetType() Is text Then
+                                                  ElseIf shown.GetType() Is boxType Then
                                                       shown.Controls.OfType(Of Button)().First().PerformClick()
                                                   Else
                                                       shown.Close()
