@@ -1,10 +1,6 @@
 ''' <summary>Placing, removing and calculating on Form1's grid, as a user does it.</summary>
 <Collection("UI")>
 Public Class CircuitTests
-    Private Shared Sub Calc(f As Form1)
-        CType(Member(f, "imp_calc"), Button).PerformClick()
-    End Sub
-
     Private Shared Function Labels(f As Form1) As String()
         Return CType(Member(f, "PictureBox1"), PictureBox).Controls.Cast(Of Control)().Select(Function(c) c.Text).ToArray()
     End Function

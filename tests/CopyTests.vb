@@ -38,7 +38,7 @@ Public Class CopyTests
                 Assert.InRange(b.Width, f.ClientSize.Width, f.Width)
                 Assert.InRange(b.Height, f.ClientSize.Height, f.Height)
                 Assert.True(Count(b, f.BackColor) > b.Width * b.Height / 16 / 4)
-                CType(Member(f, "imp_calc"), Button).PerformClick()
+                Calc(f)
                 CType(Member(f, "freq_char_grf"), Button).PerformClick()
                 Dim g = Application.OpenForms.OfType(Of freq_chr_grf)().Last()
                 Assert.Contains("BITMAP", Copied(g))

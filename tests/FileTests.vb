@@ -19,10 +19,6 @@ Public Class FileTests
         Click(Member(f, "mnuFileOpen"))
     End Sub
 
-    Private Shared Sub Calc(f As Form1)
-        CType(Member(f, "imp_calc"), Button).PerformClick()
-    End Sub
-
     <Fact>
     Public Sub A_saved_region_opens_again_with_the_same_labels_and_impedance()
         Run(Sub()

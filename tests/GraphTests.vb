@@ -8,7 +8,7 @@ Public Class GraphTests
         f = Start()
         Place(f, 0, 0, "Resistor", "100")
         Place(f, 1, 0, "Coil", "10", "ｍＨ")
-        CType(Member(f, "imp_calc"), Button).PerformClick()
+        Calc(f)
         CType(Member(f, "freq_char_grf"), Button).PerformClick()
         Return Application.OpenForms.OfType(Of freq_chr_grf)().Last()
     End Function

@@ -182,6 +182,10 @@ Public Module Ui
         DoubleClickAt(Member(f, "PictureBox1"), 80 + 76 * col + 74, 100 + 40 * row + 10)
     End Sub
 
+    Public Sub Calc(f As Form1)
+        CType(Member(f, "imp_calc"), Button).PerformClick()
+    End Sub
+
     Public Function Result(f As Form1) As String
         Return String.Join(" ", {"imp_rl_lbl", "imp_rl_unit", "kyosu_unit", "imp_ig_lbl", "imp_ig_unit", "abs_imp_lbl", "abs_imp_unit", "isou_kaku"}.Select(Function(n) CType(Member(f, n), Label).Text))
     End Function
