@@ -19,6 +19,15 @@ Public Class GraphTests
         Return b
     End Function
 
+    ''' <summary>|Z| and phase in degrees of the series R 100 Ω and L 10 ｍＨ that Graph draws.</summary>
+    Private Shared Function Magnitude(fr As Double) As Double
+        Return Math.Sqrt(100 ^ 2 + (2 * Math.PI * fr * 0.01) ^ 2)
+    End Function
+
+    Private Shared Function Phase(fr As Double) As Double
+        Return Math.Atan(2 * Math.PI * fr * 0.01 / 100) * 180 / Math.PI
+    End Function
+
     ''' <summary>Whether a red curve pixel lies within 3 px of (x, y).</summary>
     Private Shared Function RedNear(b As Bitmap, x As Double, y As Double) As Boolean
         For dx = -3 To 3
@@ -44,8 +53,8 @@ Public Class GraphTests
                 Dim w = imp.Width, h = imp.Height
                 For Each fr In {1000.0, 10000.0, 100000.0}
                     Dim x = (Math.Log10(fr) - 2) * w / 4
-                    Dim z = Math.Sqrt(100 ^ 2 + (2 * Math.PI * fr * 0.01) ^ 2)
-                    Dim deg = Math.Atan(2 * Math.PI * fr * 0.01 / 100) * 180 / Math.PI
+                    Dim z = Magnitude(fr)
+                    Dim deg = Phase(fr)
                     Assert.True(RedNear(imp, x, h - (Math.Log10(z) - 2) * h / 6), "|Z| at " & fr)
                     Assert.True(RedNear(phs, x, h - deg * h / 180), "phase at " & fr)
                     Assert.False(RedNear(imp, x, h - (Math.Log10(z) - 2) * h / 6 - 20), "no |Z| above at " & fr)
@@ -149,8 +158,8 @@ Public Class GraphTests
                 Dim w = page.Width - left - s.Margins.Right, h = (page.Height - top - s.Margins.Bottom) / 3, gap = (page.Height - top - s.Margins.Bottom) / 20
                 For Each fr In {1000.0, 10000.0, 100000.0}
                     Dim x = left + (Math.Log10(fr) - 2) * w / 4
-                    Dim z = Math.Sqrt(100 ^ 2 + (2 * Math.PI * fr * 0.01) ^ 2)
-                    Dim deg = Math.Atan(2 * Math.PI * fr * 0.01 / 100) * 180 / Math.PI
+                    Dim z = Magnitude(fr)
+                    Dim deg = Phase(fr)
                     Assert.True(RedNear(page, x, top + h - (Math.Log10(z) - 2) * h / 6), "|Z| at " & fr)
                     Assert.True(RedNear(page, x, top + 2 * h + gap - deg * h / 180), "phase at " & fr)
                 Next
