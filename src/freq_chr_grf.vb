@@ -1260,6 +1260,8 @@ err1:
             '印刷ダイアログを表示する  
             If PrintDialog1.ShowDialog() = DialogResult.OK Then
                 'PrintDocumentの印刷を開始する  
+                ' Mono's preview leaves its own controller on the document: print through a standard one.
+                PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
                 PrintDocument1.Print()
 
             End If

@@ -180,14 +180,24 @@ Public Class GraphTests
                 Dim pdf = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
                 Dim before = If(IO.Directory.Exists(pdf), IO.Directory.GetFiles(pdf).Length, 0)
                 Dim seen = Messages.Count, opened = Dialogs.Count
+                ' The preview stays open until it has rendered its page, as a user sees it.
+                Dim rendered = 0, t0 = Now
+                AddHandler CType(Member(g, "PrintDocument1"), PrintDocument).EndPrint, Sub() rendered += 1
+                Answer(Sub(d)
+                           While rendered = 0 AndAlso (Now - t0).TotalSeconds < 10
+                               Application.DoEvents()
+                           End While
+                           d.Close()
+                       End Sub)
                 Click(Member(g, "mnuPrintPreview"))
+                Assert.Equal(1, rendered)
                 Answer(Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
                 Click(Member(g, "mnuPrintPageSetup"))
                 Answer(Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
                 Click(Member(g, "mnuPrintPrint"))
                 Assert.Equal(opened + 3, Dialogs.Count)
                 Assert.Equal(seen, Messages.Count)
-                Dim t0 = Now
+                t0 = Now
                 While (Now - t0).TotalSeconds < 15 AndAlso If(IO.Directory.Exists(pdf), IO.Directory.GetFiles(pdf).Length, 0) = before
                     Threading.Thread.Sleep(200)
                 End While

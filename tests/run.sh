@@ -3,9 +3,11 @@
 set -euo pipefail
 cd "$(dirname "$0")/.."
 pkgs="mono-complete xvfb xauth fonts-droid-fallback libx11-dev cups printer-driver-cups-pdf xclip"
-if ! dpkg -s $pkgs >/dev/null 2>&1; then
+viewer="netsurf-gtk"  # the help viewer for Help > Contents (MONO_HELP_VIEWER in the README's start command)
+if ! dpkg -s $pkgs $viewer >/dev/null 2>&1; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $pkgs >/dev/null
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -qq --no-install-recommends $viewer >/dev/null
 fi
 # The printer: a cups-pdf queue, the default; printed pages land as PDF files in ~/PDF.
 pgrep -x cupsd >/dev/null || cupsd
