@@ -164,6 +164,7 @@ Public Class Form1
 		For gx As Integer = 0 To max_bk_x + 1
 			grfGraphics.DrawLine(grdpen, mlux - 2 + (lbl_w + sukima_x) * gx, mluy + 27, mlux - 2 + (lbl_w + sukima_x) * gx, mluy + 27 + (lbl_h + sukima_y) * (max_bk_y))
 		Next
+		grdpen.Dispose()
 	End Sub
 
 	''' <summary>
@@ -205,6 +206,7 @@ Public Class Form1
 			PictureBox1.Refresh()
 			myGraph.DrawRectangle(penColor, cir_lft_x, cir_lft_y, rWidth, rHeight)
 		End If
+		myGraph.Dispose()
 	End Sub
 
 	Private Sub PictureBox1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseUp
@@ -1306,7 +1308,7 @@ ERR_PROC:
 							nolbl = 0
 							noyokolbl = 1
 							Exit For
-						ElseIf bk_x = max_bk_x And bk_y = max_bk_y Then
+						ElseIf k = max_bk_x And h = max_bk_y Then
 							MsgBox("素子を配置してください。", MsgBoxStyle.Exclamation, titlebar_title)
 							Exit Sub
 						End If
@@ -2515,9 +2517,9 @@ System.EventArgs) Handles freq_unit.SelectedIndexChanged
 
 	''' <summary>
 	''' Saves only the cells inside the last drag rectangle, from the cell under its start
-	''' corner to the cell under its end corner, plus left-strip lines in those rows. A start
-	''' corner in the left strip (lu_bk_x = 15) writes no grid cells, only those lines. The
-	''' "count" record comes last.
+	''' corner to the cell under its end corner (a corner outside the grid stands for its edge),
+	''' plus left-strip lines in those rows. A start corner in the left strip (lu_bk_x = 15)
+	''' writes no grid cells, only those lines. The "count" record comes last.
 	''' </summary>
 	Private Sub FileSaveAs()
 		Dim srfile As System.IO.StreamWriter
@@ -2528,15 +2530,15 @@ System.EventArgs) Handles freq_unit.SelectedIndexChanged
 		If mlux - sukima_x <= cir_lft_x And cir_lft_x <= mlux Then
 			lu_bk_x = max_bk_x + 1
 		Else
-			lu_bk_x = (cir_lft_x - mlux) \ (lbl_w + sukima_x)
+			lu_bk_x = Max(0, (cir_lft_x - mlux) \ (lbl_w + sukima_x))
 		End If
-		lu_bk_y = (cir_lft_y - mluy) \ (lbl_h + sukima_y)
+		lu_bk_y = Max(0, (cir_lft_y - mluy) \ (lbl_h + sukima_y))
 		If mlux + (lbl_w + sukima_x) * (max_bk_x + 1) < cir_lft_x Or mluy + 27 + (lbl_h + sukima_y) * max_bk_y < cir_lft_y Then
 			MsgBox("素子の選択範囲を変更して下さい。", MsgBoxStyle.Exclamation, titlebar_title)
 			Exit Sub
 		End If
-		rd_bk_x = (cir_rgt_x - mlux) \ (lbl_w + sukima_x)
-		rd_bk_y = (cir_rgt_y - mluy) \ (lbl_h + sukima_y)
+		rd_bk_x = Min(max_bk_x, (cir_rgt_x - mlux) \ (lbl_w + sukima_x))
+		rd_bk_y = Min(max_bk_y, (cir_rgt_y - mluy) \ (lbl_h + sukima_y))
 
 		' A never-saved circuit gets a name from the current time; "\m" in the format is a
 		' literal letter m.

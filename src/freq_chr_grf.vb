@@ -1594,9 +1594,9 @@ err1:
 
         If phssclno = 0 Then
             '縦軸 位相角に対する軸上の目盛
-            p_end = p_start + 30 * y1max
             y1min = 0
             y1max = 4
+            p_end = p_start + 30 * y1max
             With Me
                 For YY = y1min To y1max
                     '縦軸に引く線の位置

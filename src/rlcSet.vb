@@ -84,7 +84,7 @@ Public Class rlcSet
         If Not IsNumeric(resistance.Text) Then
             resistance.Text = "" : btnOK.Enabled = False
         Else
-            r = Val(resistance.Text)
+            r = CDbl(resistance.Text)
             sel_Image = Image_r
         End If
     End Sub
@@ -125,7 +125,7 @@ Public Class rlcSet
         If Not IsNumeric(inductance.Text) Then
             inductance.Text = "" : btnOK.Enabled = False
         Else
-            l = Val(inductance.Text)
+            l = CDbl(inductance.Text)
             sel_Image = Image_l
         End If
     End Sub
@@ -162,7 +162,7 @@ Public Class rlcSet
         If Not IsNumeric(capacity.Text) Then
             capacity.Text = ""
         Else
-            c = Val(capacity.Text) : sel_Image = Image_c
+            c = CDbl(capacity.Text) : sel_Image = Image_c
         End If
     End Sub
     Private Sub capacity_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles capacity.KeyDown

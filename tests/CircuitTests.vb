@@ -21,6 +21,10 @@ Public Class CircuitTests
                 Assert.Equal(0.00001, CType(Member(f, "l"), Double())(0), 15)
                 Assert.Equal(1.0E-10, CType(Member(f, "c"), Double())(0), 15)
                 Assert.Equal(4, Member(f, "sosi_count"))
+                ' A thousands separator passes the numeric check and counts in the value.
+                Remove(f, "sosilbl", 1)
+                Place(f, 0, 0, "Resistor", "1,000")
+                Assert.Equal(1000.0, CType(Member(f, "r"), Double())(0))
                 Finish(f)
             End Sub)
     End Sub
