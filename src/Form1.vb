@@ -1523,8 +1523,8 @@ ERR_PROC:
 		'行の確定
 		Dim wk_bk_x As Integer
 		Dim k As Integer
-		Dim kk11 As Integer
-		Dim kk22 As Integer
+		Dim wk_bk_y As Integer
+		Dim h As Integer
 		For k = bk_x + 1 To max_bk_x
 			para_seri_cal()
 			If no2_ct_flg = 0 OrElse (nolbl = 1 And noyokolbl = 1) Then
@@ -1535,7 +1535,7 @@ ERR_PROC:
 		no1_r_bk_x = bk_x
 		no1_r_bk_y = bk_y
 		wk_bk_x = no1_r_bk_x
-		kk11 = no1_r_bk_y
+		wk_bk_y = no1_r_bk_y
 		zc = z
 		If zc.real = 0 And zc.image = 0 Then
 			paranotflg = 1
@@ -1546,7 +1546,7 @@ ERR_PROC:
 		bk_x = no2_ct_bk_x
 		bk_y = no2_ct_bk_y
 
-		For kk22 = bk_y To max_bk_y
+		For h = bk_y To max_bk_y
 			If no2_ct_flg = 1 Then
 				bk_x = no2_ct_bk_x
 				bk_y = no2_ct_bk_y
@@ -1612,7 +1612,7 @@ ERR_PROC:
 		Next
 
 		no1_r_bk_x = wk_bk_x
-		no1_r_bk_y = kk11
+		no1_r_bk_y = wk_bk_y
 		bk_x = no3_ct_bk_x
 		bk_y = no3_ct_bk_y
 		no2_ct_flg = 0
@@ -1979,15 +1979,15 @@ ERR_PROC:
 	''' turns them back to black.
 	''' </summary>
 	Private Sub somojikuro()
-		Dim parappz, parappyu As Integer
-		For parappz = 0 To 14
-			For parappyu = 0 To 14
-				If 0 < sosi(lblcnt(parappz, parappyu).sosino) Then
-					sosilbl(lblcnt(parappz, parappyu).sosino).ForeColor = Color.Black
+		Dim cell_x, cell_y As Integer
+		For cell_x = 0 To 14
+			For cell_y = 0 To 14
+				If 0 < sosi(lblcnt(cell_x, cell_y).sosino) Then
+					sosilbl(lblcnt(cell_x, cell_y).sosino).ForeColor = Color.Black
 				Else
 				End If
-			Next parappyu
-		Next parappz
+			Next cell_y
+		Next cell_x
 	End Sub
 
 	'周波数の入力値（数値）を選択状態にする＊
@@ -2391,64 +2391,64 @@ System.EventArgs) Handles freq_unit.SelectedIndexChanged
 		lbl_left = mlux + (lbl_w + sukima_x) * u
 		lbl_top = mluy + (lbl_h + sukima_y) * v
 		'素子の文字定数設定
-		Dim crate As String
-		Dim cltxt As String
-		Dim cktxt As String
-		Dim clctkst As String
-		Dim clckst As String
-		Dim cldispst As String
+		Dim c_txt As String
+		Dim rut_txt As String
+		Dim r_txt As String
+		Dim lut_txt As String
+		Dim l_txt As String
+		Dim cut_txt As String
 		Select Case lblcnt(u, v).rlcflg
 			Case 0
 				If r(lblcnt(u, v).rlcno) < 1 Then
-					cltxt = "ｍΩ"
-					cktxt = Str(r(lblcnt(u, v).rlcno) * 1000)
+					rut_txt = "ｍΩ"
+					r_txt = Str(r(lblcnt(u, v).rlcno) * 1000)
 				ElseIf 1 <= r(lblcnt(u, v).rlcno) And r(lblcnt(u, v).rlcno) < 1000 Then
-					cltxt = "Ω"
-					cktxt = Str(r(lblcnt(u, v).rlcno))
+					rut_txt = "Ω"
+					r_txt = Str(r(lblcnt(u, v).rlcno))
 				ElseIf 1000 <= r(lblcnt(u, v).rlcno) And r(lblcnt(u, v).rlcno) < 1000000 Then
-					cltxt = "ＫΩ"
-					cktxt = CDbl(Str(r(lblcnt(u, v).rlcno))) / 1000
+					rut_txt = "ＫΩ"
+					r_txt = CDbl(Str(r(lblcnt(u, v).rlcno))) / 1000
 				ElseIf 1000000 <= r(lblcnt(u, v).rlcno) And r(lblcnt(u, v).rlcno) < 1000000000 Then
-					cltxt = "ＭΩ"
-					cktxt = CDbl(Str(r(lblcnt(u, v).rlcno))) / 1000000
+					rut_txt = "ＭΩ"
+					r_txt = CDbl(Str(r(lblcnt(u, v).rlcno))) / 1000000
 				ElseIf 1000000000 <= r(lblcnt(u, v).rlcno) And r(lblcnt(u, v).rlcno) < 1000000000000 Then
-					cltxt = "ＧΩ"
-					cktxt = CDbl(Str(r(lblcnt(u, v).rlcno))) / 1000000000
+					rut_txt = "ＧΩ"
+					r_txt = CDbl(Str(r(lblcnt(u, v).rlcno))) / 1000000000
 				End If
 			Case 1
 				If l(lblcnt(u, v).rlcno) < 0.000001 Then
-					clctkst = "ｎＨ"
-					clckst = Str(l(lblcnt(u, v).rlcno) * 1000000000)
+					lut_txt = "ｎＨ"
+					l_txt = Str(l(lblcnt(u, v).rlcno) * 1000000000)
 				ElseIf 0.000001 <= l(lblcnt(u, v).rlcno) And l(lblcnt(u, v).rlcno) < 0.001 Then
-					clctkst = "μＨ"
-					clckst = Str(l(lblcnt(u, v).rlcno) * 1000000)
+					lut_txt = "μＨ"
+					l_txt = Str(l(lblcnt(u, v).rlcno) * 1000000)
 				ElseIf 0.001 <= l(lblcnt(u, v).rlcno) And l(lblcnt(u, v).rlcno) < 1 Then
-					clctkst = "ｍＨ"
-					clckst = Str(l(lblcnt(u, v).rlcno) * 1000)
+					lut_txt = "ｍＨ"
+					l_txt = Str(l(lblcnt(u, v).rlcno) * 1000)
 				ElseIf 1 <= l(lblcnt(u, v).rlcno) Then
-					clctkst = "Ｈ"
-					clckst = Str(l(lblcnt(u, v).rlcno))
+					lut_txt = "Ｈ"
+					l_txt = Str(l(lblcnt(u, v).rlcno))
 				End If
 			Case 2
 				If c(lblcnt(u, v).rlcno) < 0.000000001 Then
-					cldispst = "ＰＦ"
-					crate = Str(c(lblcnt(u, v).rlcno) * 1000000000000)
+					cut_txt = "ＰＦ"
+					c_txt = Str(c(lblcnt(u, v).rlcno) * 1000000000000)
 				ElseIf 0.000000001 <= c(lblcnt(u, v).rlcno) And c(lblcnt(u, v).rlcno) < 0.000001 Then
-					cldispst = "ｎＦ"
-					crate = Str(c(lblcnt(u, v).rlcno) * 1000000000)
+					cut_txt = "ｎＦ"
+					c_txt = Str(c(lblcnt(u, v).rlcno) * 1000000000)
 				ElseIf 0.000001 <= c(lblcnt(u, v).rlcno) And c(lblcnt(u, v).rlcno) < 1 Then
-					cldispst = "μＦ"
-					crate = Str(c(lblcnt(u, v).rlcno) * 1000000)
+					cut_txt = "μＦ"
+					c_txt = Str(c(lblcnt(u, v).rlcno) * 1000000)
 				ElseIf 1 <= c(lblcnt(u, v).rlcno) Then
-					cldispst = "Ｆ"
-					crate = Str(c(lblcnt(u, v).rlcno))
+					cut_txt = "Ｆ"
+					c_txt = Str(c(lblcnt(u, v).rlcno))
 				End If
 			Case Else
 		End Select
 		Select Case lblcnt(u, v).rlcflg
 			Case 0
 				With sosilbl(lblcnt(u, v).sosino)
-					.Text = cktxt + cltxt
+					.Text = r_txt + rut_txt
 					.Font = New Font("Arial", 8.25)
 					.TextAlign = ContentAlignment.TopCenter
 					.Image = Image.FromFile("抵抗.bmp")
@@ -2456,7 +2456,7 @@ System.EventArgs) Handles freq_unit.SelectedIndexChanged
 				End With
 			Case 1
 				With sosilbl(lblcnt(u, v).sosino)
-					.Text = clckst + clctkst
+					.Text = l_txt + lut_txt
 					.Font = New Font("Arial", 8.25)
 					.TextAlign = ContentAlignment.TopCenter
 					.Image = Image.FromFile("コイル.bmp")
@@ -2464,7 +2464,7 @@ System.EventArgs) Handles freq_unit.SelectedIndexChanged
 				End With
 			Case 2
 				With sosilbl(lblcnt(u, v).sosino)
-					.Text = crate + cldispst
+					.Text = c_txt + cut_txt
 					.Font = New Font("Arial", 8.25)
 					.TextAlign = ContentAlignment.TopCenter
 					.Image = Image.FromFile("コンデンサ.bmp")
@@ -2806,7 +2806,7 @@ System.EventArgs) Handles freq_unit.SelectedIndexChanged
 	' Reference to the User32 "GetWindowRect" function ...
 
 	Private Declare Function GetWindowRect Lib "user32.dll" _
-	 (ByVal hwnd As IntPtr, ByRef IpRect As RECT) As Integer
+	 (ByVal hwnd As IntPtr, ByRef lpRect As RECT) As Integer
 
 	''' <summary>
 	''' This raster operation copies the source pixels unchanged.
