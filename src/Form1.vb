@@ -282,7 +282,7 @@ Public Class Form1
 			'「素子のセット」ダイアログボックスを起動時の処理
 			If dlgrlcSet.ShowDialog() = Windows.Forms.DialogResult.OK Then
 				'「素子のセット」ダイアログボックスの「抵抗」をクリック＆
-				If CType(dlgrlcSet.sel_Image, Object) Is CType(dlgrlcSet.Image_r, Object) Then
+				If dlgrlcSet.sel_Image Is dlgrlcSet.Image_r Then
 					' sel_Image is matched by reference to the dialog's own images, so the
 					' dialog must hand back one of those exact objects. First-time placements
 					' take the next never-used index r_no and label number sosi_count. Once
@@ -389,7 +389,7 @@ Public Class Form1
 						MsgBox("これ以上抵抗は配置出来ません", MsgBoxStyle.Critical, titlebar_title)
 						Exit Sub
 					End If
-				ElseIf CType(dlgrlcSet.sel_Image, Object) Is CType(dlgrlcSet.Image_l, Object) Then
+				ElseIf dlgrlcSet.sel_Image Is dlgrlcSet.Image_l Then
 					If l_no <= sosi_No_Max Then
 						lblcnt(bk_x, bk_y).sosino = sosi_count
 						lblcnt(bk_x, bk_y).rlcflg = 1
@@ -461,7 +461,7 @@ Public Class Form1
 						MsgBox("これ以上コイルは配置出来ません", MsgBoxStyle.Critical, titlebar_title)
 						Exit Sub
 					End If
-				ElseIf CType(dlgrlcSet.sel_Image, Object) Is CType(dlgrlcSet.Image_c, Object) Then
+				ElseIf dlgrlcSet.sel_Image Is dlgrlcSet.Image_c Then
 					If c_no <= sosi_No_Max Then
 						lblcnt(bk_x, bk_y).sosino = sosi_count
 						lblcnt(bk_x, bk_y).rlcflg = 2
@@ -533,7 +533,7 @@ Public Class Form1
 						MsgBox("これ以上コンデンサは配置出来ません", MsgBoxStyle.Critical, titlebar_title)
 						Exit Sub
 					End If
-				ElseIf CType(dlgrlcSet.sel_Image, Object) Is CType(dlgrlcSet.Image_yoko, Object) Then
+				ElseIf dlgrlcSet.sel_Image Is dlgrlcSet.Image_yoko Then
 					' Wire numbers 1 to 15 are handed out in order, and after that freed ones
 					' are reused from 1 upward.
 					If yoko_no <= 15 Then

@@ -20,16 +20,12 @@ Public Class impcalc
             c_z.real = c_r
             c_z.image = 2 * PI * c_freq * c_l
         End If
-        Dim c_rlcimp As Double
         ' Magnitude of R + jX. For example, R = 3 and X = 4 give 5.
-        c_rlcimp = hypot(c_z)
-        Return c_rlcimp
+        Return hypot(c_z)
     End Function
 
     Public Function hypot(ByVal a As FUKUSOSU) As Double
-        Dim c_hypot As Double
-        c_hypot = Math.Sqrt(a.real ^ 2 + a.image ^ 2)
-        Return c_hypot
+        Return Math.Sqrt(a.real ^ 2 + a.image ^ 2)
     End Function
 
     Public Function rlccompimp(ByVal c_freq As Double, ByVal c_r As Double, ByVal c_l As Double, ByVal c_c As Double) As FUKUSOSU
