@@ -118,15 +118,15 @@ Public Class Form1
 			tateflg(ik) = -1
 		Next
 		'二次元配列(素子ラベル内容)の初期化
-		For bk_x = 0 To 14
-			For bk_y = 0 To 14
+		For bk_x = 0 To max_bk_x
+			For bk_y = 0 To max_bk_y
 				lblcnt(bk_x, bk_y).sosino = 0
 				yokoban(bk_x, bk_y) = 0
 			Next bk_y
 		Next bk_x
 		'二次元配列(縦線内容)の初期化
 		For bk_x = 0 To 15
-			For bk_y = 0 To 14
+			For bk_y = 0 To max_bk_y
 				tateban(bk_x, bk_y) = 0
 			Next bk_y
 		Next bk_x
@@ -942,7 +942,7 @@ Public Class Form1
 			kyosu_unit.Text = "＋ｊ"
 			isou_kaku.Text = yukou_4(isou)
 		ElseIf 0 < z.real Then
-			isou = Math.Atan(z.image / z.real) * 180 / 3.141592
+			isou = Math.Atan(z.image / z.real) * 180 / impcalc.PI
 			If 0 <= isou Then
 				kyosu_unit.Text() = "＋ｊ"
 				isou_kaku.Text() = yukou_4(isou)
@@ -952,13 +952,13 @@ Public Class Form1
 				isou_kaku.Text() = -1 * yukou_4(isou)
 			End If
 		ElseIf z.real < 0 And z.image < 0 Then
-			isou = Math.Atan(z.image / z.real) * 180 / 3.141592
+			isou = Math.Atan(z.image / z.real) * 180 / impcalc.PI
 			isou = isou - 180
 			isou = -1 * isou
 			kyosu_unit.Text() = "－ｊ"
 			isou_kaku.Text() = -1 * yukou_4(isou)
 		ElseIf z.real < 0 And 0 < z.image Then
-			isou = Math.Atan(z.image / z.real) * 180 / 3.141592
+			isou = Math.Atan(z.image / z.real) * 180 / impcalc.PI
 			isou = isou + 180
 			kyosu_unit.Text() = "＋ｊ"
 			isou_kaku.Text() = yukou_4(isou)
@@ -1131,12 +1131,12 @@ ERR_PROC:
 		ElseIf z.real = 0 And z.image = 0 Then
 			isou = 0
 		ElseIf 0 < z.real Then
-			isou = Math.Atan(z.image / z.real) * 180 / 3.141592
+			isou = Math.Atan(z.image / z.real) * 180 / impcalc.PI
 		ElseIf z.real < 0 And z.image < 0 Then
-			isou = Math.Atan(z.image / z.real) * 180 / 3.141592
+			isou = Math.Atan(z.image / z.real) * 180 / impcalc.PI
 			isou = isou - 180
 		ElseIf z.real < 0 And 0 < z.image Then
-			isou = Math.Atan(z.image / z.real) * 180 / 3.141592
+			isou = Math.Atan(z.image / z.real) * 180 / impcalc.PI
 			isou = isou + 180
 		Else
 		End If
@@ -1216,12 +1216,12 @@ ERR_PROC:
 		ElseIf z.real = 0 And z.image = 0 Then
 			isou = 0
 		ElseIf 0 < z.real Then
-			isou = Math.Atan(z.image / z.real) * 180 / 3.141592
+			isou = Math.Atan(z.image / z.real) * 180 / impcalc.PI
 		ElseIf z.real < 0 And z.image < 0 Then
-			isou = Math.Atan(z.image / z.real) * 180 / 3.141592
+			isou = Math.Atan(z.image / z.real) * 180 / impcalc.PI
 			isou = isou - 180
 		ElseIf z.real < 0 And 0 < z.image Then
-			isou = Math.Atan(z.image / z.real) * 180 / 3.141592
+			isou = Math.Atan(z.image / z.real) * 180 / impcalc.PI
 			isou = isou + 180
 		Else
 		End If
@@ -1980,8 +1980,8 @@ ERR_PROC:
 	''' </summary>
 	Private Sub somojikuro()
 		Dim cell_x, cell_y As Integer
-		For cell_x = 0 To 14
-			For cell_y = 0 To 14
+		For cell_x = 0 To max_bk_x
+			For cell_y = 0 To max_bk_y
 				If 0 < sosi(lblcnt(cell_x, cell_y).sosino) Then
 					sosilbl(lblcnt(cell_x, cell_y).sosino).ForeColor = Color.Black
 				Else
@@ -2192,15 +2192,15 @@ System.EventArgs) Handles freq_unit.SelectedIndexChanged
 			tateflg(j) = -1
 		Next j
 		'素子、横線配列をクリア
-		For bk_x = 0 To 14
-			For bk_y = 0 To 14
+		For bk_x = 0 To max_bk_x
+			For bk_y = 0 To max_bk_y
 				lblcnt(bk_x, bk_y).sosino = 0
 				yokoban(bk_x, bk_y) = 0
 			Next
 		Next
 		'縦線配列をクリア
 		For bk_x = 0 To 15
-			For bk_y = 0 To 14
+			For bk_y = 0 To max_bk_y
 				tateban(bk_x, bk_y) = 0
 			Next
 		Next
