@@ -11,7 +11,7 @@ if ! dpkg -s $pkgs $viewer >/dev/null 2>&1; then
 fi
 # The printer: a cups-pdf queue, the default; printed pages land as PDF files in ~/PDF.
 pgrep -x cupsd >/dev/null || cupsd
-for i in $(seq 20); do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
+for i in $(seq 20); do LC_ALL=C lpstat -r 2>/dev/null | grep -qx 'scheduler is running' && break; sleep 0.5; done
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
 lpadmin -d PDF
 dotnet build tests/Tests.vbproj -nologo -v q
